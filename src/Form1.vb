@@ -2,10 +2,10 @@ Imports System.Threading 'This is neccesary to allow the showing of the popup th
 Imports System.Windows.Forms.Application
 
 Public Class Form1
-    Private WithEvents S As Sound
+    Private WithEvents S As New Sound
     Private MaxVol As Integer
     Private MouseOn As Double 'The time the mouse was last over the picture - In milliseconds from computer startup when comp. starts
-    Private Changed As Boolean 'Stores if the volume as already been changed or the mute swapped
+    Private Changed As Boolean = True 'Stores if the volume as already been changed or the mute swapped
     Private T As Threading.Thread 'The thread that will wait before the popup appears
     Private MousePos As Point 'The cursor's position when the cursor first hovers over the I - Used to check if the mouse is still there before showing the popup
     Private PreviousX As Integer

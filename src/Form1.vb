@@ -80,7 +80,6 @@ Public Class Form1
             Me.Invoke(d, New Object() {})
         Else 'Show the form if NEEDED
             If Me.Opacity = 0 Then
-                Me.Opacity = 100
                 'Update the volume control image
                 If S.GetMuted Then
                     pbMute.Image = My.Resources.SoundOff
@@ -95,6 +94,7 @@ Public Class Form1
                 If Me.Left + Me.Width > My.Computer.Screen.Bounds.Width Then Me.Left = My.Computer.Screen.Bounds.Width - Me.Width
                 If Me.Top + Me.Height > My.Computer.Screen.Bounds.Height Then Me.Top = My.Computer.Screen.Bounds.Height - Me.Height
                 Cursor.Position = New Point(Me.Left + Me.Marker.Left, Cursor.Position.Y)
+                Me.Opacity = 100 'Only once it is in place, or BW sees the cursor outside it and hides it again
                 Me.TopMost = True
             End If
         End If

@@ -289,10 +289,11 @@ Public Class Form1
             Dim wRequest As System.Net.HttpWebRequest = System.Net.WebRequest.Create(URL)
             wRequest.Method = "GET"
             wRequest.Timeout = 10000
-            Dim wResponse As System.Net.WebResponse = wRequest.GetResponse()
-            Dim objReader As IO.StreamReader
-            objReader = New IO.StreamReader(wResponse.GetResponseStream, System.Text.Encoding.UTF8)
-            Return objReader.ReadToEnd()
+            Using wResponse As System.Net.WebResponse = wRequest.GetResponse() 'Closed, or it keeps the connection from the next check
+                Dim objReader As IO.StreamReader
+                objReader = New IO.StreamReader(wResponse.GetResponseStream, System.Text.Encoding.UTF8)
+                Return objReader.ReadToEnd()
+            End Using
         Catch ex As Exception
             Return "error"
         End Try

@@ -32,8 +32,10 @@ Public Class MenuTests
             R.Form.BeginInvoke(Sub() R.Form.ToolStripMenuItem5.PerformClick()) 'No server
             Assert.Equal("An error occured checking for the update.", AnswerMessageBox("OK"))
             Using New StandInUpdateServer(My.Application.Info.Version.ToString())
-                R.Form.BeginInvoke(Sub() R.Form.ToolStripMenuItem5.PerformClick())
-                Assert.Equal("You have the newest version", AnswerMessageBox("OK"))
+                For Each Check In {1, 2, 3} 'Each check frees its connection for the next
+                    R.Form.BeginInvoke(Sub() R.Form.ToolStripMenuItem5.PerformClick())
+                    Assert.Equal("You have the newest version", AnswerMessageBox("OK"))
+                Next
             End Using
             Using New StandInUpdateServer("9.9.9.9")
                 R.Form.BeginInvoke(Sub() R.Form.ToolStripMenuItem5.PerformClick())

@@ -8,7 +8,6 @@ Public Class PopupTests
         Cursor.Position = At
         R.Raise("I_MouseMove", New MouseEventArgs(MouseButtons.None, 0, At.X, At.Y, 0))
         Assert.True(WaitUntil(Function() R.Form.Opacity = 1), "The popup did not show")
-        R.OnUI(Sub() R.Form.Update()) 'ShowIt has placed it
     End Sub
 
     <Fact>
@@ -19,7 +18,6 @@ Public Class PopupTests
             Thread.Sleep(200)
             Assert.Equal(0.0, R.Form.Opacity) 'Not before PopupTime
             Assert.True(WaitUntil(Function() R.Form.Opacity = 1))
-            R.OnUI(Sub() R.Form.Update())
             Assert.InRange(R.Form.Left + R.Form.Width / 2, 499, 501)
             Assert.InRange(R.Form.Top + R.Form.Height / 2, 399, 401)
             Assert.Equal(New Point(R.Form.Left + R.Form.Marker.Left, 400), Cursor.Position)

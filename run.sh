@@ -13,7 +13,7 @@ if [ -z "$DISPLAY" ]; then
 fi
 # The font that the forms were laid out with, paths with backslashes, and the stand-in Windows mixer
 export FONTCONFIG_FILE=$root/stubs/fonts.conf MONO_IOMAP=all PATH=$root/stubs:$PATH
-# On Windows the Run key always exists; Mono's registry makes it when something writes to it
+# On Windows the Run key always exists; Mono's registry lacks it until it is made
 mkdir -p /etc/mono/registry/LocalMachine/software/microsoft/windows/currentversion/run
 case "$1" in
   test)

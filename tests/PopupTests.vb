@@ -3,18 +3,22 @@ Public Class PopupTests
         My.Settings.Reset() 'PopupTime 400, HoverTimeMute 500, HoverTimeVolume 0
     End Sub
 
-    'Rests the pointer on the tray icon, through the icon's own handler, until the popup is up
-    Private Sub ShowPopup(ByVal R As RunningForm, ByVal At As Point)
+    'Rests the pointer on the tray icon, through the icon's own handler
+    Private Sub RestOnIcon(ByVal R As RunningForm, ByVal At As Point)
         Cursor.Position = At
         R.Raise("I_MouseMove", New MouseEventArgs(MouseButtons.None, 0, At.X, At.Y, 0))
+    End Sub
+
+    'Rests the pointer on the tray icon until the popup is up
+    Private Sub ShowPopup(ByVal R As RunningForm, ByVal At As Point)
+        RestOnIcon(R, At)
         Assert.True(WaitUntil(Function() R.Form.Opacity = 1), "The popup did not show")
     End Sub
 
     <Fact>
     Public Sub RestingOnTheIconShowsThePopupAtThePointerOnScreen()
         Using R As New RunningForm("32768 1")
-            Cursor.Position = New Point(500, 400)
-            R.Raise("I_MouseMove", New MouseEventArgs(MouseButtons.None, 0, 500, 400, 0))
+            RestOnIcon(R, New Point(500, 400))
             Thread.Sleep(200)
             Assert.Equal(0.0, R.Form.Opacity) 'Not before PopupTime
             Assert.True(WaitUntil(Function() R.Form.Opacity = 1))

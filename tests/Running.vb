@@ -12,7 +12,7 @@ Public Class RunningForm
 
     Shared Sub New()
         Microsoft.Win32.Registry.LocalMachine.CreateSubKey(RunKey).Close()
-        StandInUpdateServer.PointAt(9) 'Nothing listens there: the update check at start fails quietly
+        StandInUpdateServer.PointAt(StandInUpdateServer.NoServer) 'The update check at start fails quietly
     End Sub
 
     'Mixer: what the stand-in mixer holds, "volume mute"
@@ -99,6 +99,7 @@ End Module
 Public Class StandInUpdateServer
     Implements IDisposable
 
+    Public Const NoServer As Integer = 9 'Nothing listens there
     Private ReadOnly Server As Process
 
     Public Sub New(ByVal Version As String)
@@ -121,6 +122,6 @@ Public Class StandInUpdateServer
     Public Sub Dispose() Implements IDisposable.Dispose
         Server.Kill()
         Server.WaitForExit()
-        PointAt(9)
+        PointAt(NoServer)
     End Sub
 End Class

@@ -262,17 +262,22 @@ Public Class Form1
     Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
         'Add or remove Volume Control from Windows Start menu
         ToolStripMenuItem2.Checked = Not ToolStripMenuItem2.Checked
-        Dim reg = My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
-        If ToolStripMenuItem2.Checked Then
-            reg.SetValue("VolControl", Application.ExecutablePath.ToString())
-        Else
-            Try
-                Dim k = reg.GetValue("VolControl").ToString()
-                If k <> "" Then reg.DeleteValue("VolControl")
-            Catch ex As Exception
-            End Try
-        End If
-        reg.Close()
+        Try 'The machine's Run key is written only with an administrator's rights
+            Dim reg = My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
+            If ToolStripMenuItem2.Checked Then
+                reg.SetValue("VolControl", Application.ExecutablePath.ToString())
+            Else
+                Try
+                    Dim k = reg.GetValue("VolControl").ToString()
+                    If k <> "" Then reg.DeleteValue("VolControl")
+                Catch ex As Exception
+                End Try
+            End If
+            reg.Close()
+        Catch ex As Exception
+            ToolStripMenuItem2.Checked = Not ToolStripMenuItem2.Checked
+            MsgBox("Start with Windows could not be changed: " & ex.Message)
+        End Try
     End Sub
 
     Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click

@@ -1,6 +1,18 @@
 Public Class MenuTests
     <Fact>
     Public Sub StartWithWindowsSetsAndRemovesTheRunValue()
+        Dim Values = "/etc/mono/registry/LocalMachine/software/microsoft/windows/currentversion/run/values.xml"
+        File.Delete(Values)
+        Directory.CreateDirectory(Values) 'Mono can't write the Run key, as for a user who is no administrator
+        Try
+            Using R As New RunningForm("65535 0")
+                R.Form.BeginInvoke(Sub() R.Form.ToolStripMenuItem2.PerformClick())
+                Assert.StartsWith("Start with Windows could not be changed", AnswerMessageBox("OK"))
+                Assert.False(R.Form.ToolStripMenuItem2.Checked)
+            End Using
+        Finally
+            Directory.Delete(Values)
+        End Try
         Using Run = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(RunKey, True)
             Run.DeleteValue("VolControl", False)
         End Using

@@ -265,7 +265,7 @@ Public Class Form1
         Try 'The machine's Run key is written only with an administrator's rights
             Dim reg = My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
             If ToolStripMenuItem2.Checked Then
-                reg.SetValue("VolControl", Application.ExecutablePath.ToString())
+                reg.SetValue("VolControl", Application.ExecutablePath)
             Else
                 Try
                     Dim k = reg.GetValue("VolControl").ToString()

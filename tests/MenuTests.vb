@@ -74,7 +74,7 @@ Public Class MenuTests
     <Fact>
     Public Sub ExitEndsTheProgram()
         Dim Start As New ProcessStartInfo("mono", """" & Path.Combine(Bin, "VolumeControl.exe") & """") With {.UseShellExecute = False}
-        Start.EnvironmentVariables("http_proxy") = "http://127.0.0.1:9"
+        Start.EnvironmentVariables("http_proxy") = "http://127.0.0.1:" & StandInUpdateServer.NoServer
         Dim Popups = XDoTool("search --onlyvisible --name ^Volume.Control$")
         Using Program = Process.Start(Start)
             Assert.True(WaitUntil(Function() XDoTool("search --onlyvisible --name ^Volume.Control$") <> Popups, 20))
